@@ -3,6 +3,77 @@ Imports System.Data.OleDb
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+        actable = ClassDB.GetScalar("select [表名] from bmtb where [当前]=1")
+        acbm = ClassDB.GetScalar("select [报名表名] from bmtb where [当前]=1")
+        ClassDB.disp()
+        ' A new database has no current table yet: File > 新建 makes one.
+        If actable = "Null" Then actable = "" : acbm = ""
+        StatusStrip1.Items(0).Text = "当前表：" + acbm
+        With Grid2
+            .Cols = 3
+            .Cell(0, 1).Text = "字段"
+            .Cell(0, 2).Text = "内容"
+            .Column(2).CellType = 1
+        End With
+        If actable <> "" Then getable("select * from " & actable)
+        sxset()
+        zpbcadd()
+        For i As Integer = 2 To Grid1.Cols - 1
+            Comzp1.Items.Add(Grid1.Cell(0, i).Text)
+            Comzp2.Items.Add(Grid1.Cell(0, i).Text)
+        Next
+        Comsel.Items.AddRange(New String() {"文件名", "表中字段", "自定义文字"})
+        Comsel.SelectedIndex = 0
+        ' picView shows the whole frame; these scale its points to the frame's.
+        wl = VIDEOWIDTH / picView.Width
+        hl = VIDEOHEIGHT / picView.Height
+        cam = New Capture(0, VIDEOWIDTH, VIDEOHEIGHT, VIDEOBITSPERPIXEL, picView, Me.NumD1.Value)
+        dw = True
+        Rad1.Checked = True
+        Radfs1.Checked = True
+    End Sub
+
+    Private Sub Butsav_Click(sender As System.Object, e As System.EventArgs) Handles Butsav.Click
+        If Butsav.Tag = "E" Then
+            editdate(Grid1.Cell(Grid1.ActiveCell.Row, 1).Text)
+            Exit Sub
+        End If
+        Dim n As Integer = lrow
+        savedate()
+        If lrow > n Then
+            If Checl.Checked Then
+                For i As Integer = 1 To Grid2.Rows - 1
+                    Grid2.Cell(i, 2).Text = ""
+                Next
+            End If
+            If Chetozx.Checked Then
+                Radfs1.Checked = True
+                rac = lrow
+                getfilepath(rac)
+                getzptext(rac)
+                TabControl1.SelectedIndex = 1
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Grid2's value list for row r offers the values already stored for that row's field.
+    ''' </summary>
+    Private Sub zdvalues(ByVal r As Integer)
+        Grid2.ComboBox(2).Items.Clear()
+        If r < 2 Or actable = "" Then Exit Sub
+        Dim dr As OleDbDataReader = ClassDB.GetReader("SELECT DISTINCT [" & Grid2.Cell(r, 1).Text & "] from " & actable)
+        While dr.Read
+            Grid2.ComboBox(2).Items.Add(dr(0).ToString)
+        End While
+        ClassDB.disp()
+    End Sub
+
+    Private Sub Grid2_ComboClick(ByVal Sender As Object, ByVal e As FlexCell.Grid.ComboClickEventArgs) Handles Grid2.ComboClick
+        If e.Index = 2 Then Grid2.Cell(Grid2.ActiveCell.Row, 2).Text = Grid2.ComboBox(2).Text
+    End Sub
+
     Private Sub savedate()  '报名录入
         Dim zd, ar As String
         zd = "" : ar = ""
@@ -413,6 +484,11 @@ Partial Public Class Form1
         MsgBox("注册后方可导出为Excel。", MsgBoxStyle.Exclamation)
     End Sub
     Private Sub 退出XToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 退出XToolStripMenuItem.Click
+        Me.Close()
+    End Sub
+
+    Private Sub xjMenu_Click(sender As System.Object, e As System.EventArgs) Handles xjMenu.Click
+        FormXjtable.ShowDialog()
     End Sub
 
 

@@ -452,13 +452,14 @@ Partial Public Class Form1
         Else
             sxs = Application.StartupPath
             If sxs.Last <> "\" Then sxs = sxs & "\"
-            Me.Picold.Image = Image.FromFile(sxs.Trim & "nopho.jpg")
+            Me.Picold.Image = Image.FromStream(File.OpenRead(sxs.Trim & "nopho.jpg"))
 
         End If
     End Sub
 
     Private Sub Grid2_EnterRow(ByVal Sender As Object, ByVal e As FlexCell.Grid.EnterRowEventArgs) Handles Grid2.EnterRow
         Me.Butsav.Enabled = True
+        zdvalues(e.Row)
     End Sub
 
     Private Sub Butsav_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butsav.Enter
@@ -539,6 +540,83 @@ Partial Public Class Form1
         End Try
 
     End Sub
+    ''' <summary>
+    ''' 拍照: a frame from the camera, cut to the set size where Rec2 stands, with the photo text
+    ''' drawn on it when Chetex is set, shown in Piccut.
+    ''' </summary>
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        Dim w As Integer = Val(Me.Texcjw.Text)
+        Dim h As Integer = Val(Me.Texcjh.Text)
+        If w <= 10 Or h <= 10 Then
+            MsgBox("尺寸太少！请重新设置")
+            Exit Sub
+        End If
+        If m_ip <> IntPtr.Zero Then
+            Marshal.FreeCoTaskMem(m_ip)
+            m_ip = IntPtr.Zero
+        End If
+        m_ip = cam.GetFrame()
+        Dim frame As New Bitmap(VIDEOWIDTH, VIDEOHEIGHT, VIDEOWIDTH * VIDEOBITSPERPIXEL / 8, PixelFormat.Format24bppRgb, m_ip)
+        ' Rec2 shows on picView the part of the frame that is cut.
+        Me.Rec2.Size = New Size(w / wl, h / hl)
+        Dim x As Integer = (Me.ShapeContainer1.Left + Me.Rec2.Location.X - Me.picView.Left) * wl
+        Dim y As Integer = (Me.ShapeContainer1.Top + Me.Rec2.Location.Y - Me.picView.Top) * hl
+        Dim cut As New Bitmap(w, h)
+        Using g As Graphics = Graphics.FromImage(cut)
+            g.DrawImage(frame, New Rectangle(0, 0, w, h), New Rectangle(x, y, w, h), GraphicsUnit.Pixel)
+            If Me.Chetex.Checked Then
+                getzptext(rac)
+                Using b As New SolidBrush(Me.Butf.ForeColor)
+                    g.DrawString(zptext, Me.Butf.Font, b, Val(Me.Texleft.Text), Val(Me.Textop.Text))
+                End Using
+            End If
+        End Using
+        frame.Dispose()
+        Me.Piccut.Image = cut
+    End Sub
+
+    ''' <summary>
+    ''' 保存照片: the photo in Piccut as mypathfile, its folders made, in the Comzpgs format.
+    ''' </summary>
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        If Me.Piccut.Image Is Nothing Or mypathfile = "" Then
+            MsgBox("请先拍照，并设置照片保存路径！")
+            Exit Sub
+        End If
+        Directory.CreateDirectory(mypath)
+        Using fs As New FileStream(mypathfile, FileMode.Create)
+            Me.Piccut.Image.Save(fs, If(Me.Comzpgs.Text.Trim = ".bmp", ImageFormat.Bmp, ImageFormat.Jpeg))
+        End Using
+        Me.oldfphat = mypathfile
+        Me.Timer1.Enabled = True
+        If Me.Chetolr.Checked Then TabControl1.SelectedIndex = 0
+    End Sub
+
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+        zpstep(-1)
+    End Sub
+
+    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+        zpstep(1)
+    End Sub
+
+    ''' <summary>
+    ''' Steps d rows from rac, the table reloaded first when Cheref is set, and readies that row's
+    ''' path and photo text.
+    ''' </summary>
+    Private Sub zpstep(ByVal d As Integer)
+        If Me.Cheref.Checked Then getable("select * from " & actable)
+        If rac + d < 1 Or rac + d > lrow Then
+            MsgBox("没有这一行了！共 " & lrow & " 行")
+            Exit Sub
+        End If
+        rac = rac + d
+        Me.Texsrow.Text = rac
+        getfilepath(rac)
+        getzptext(rac)
+        Me.Piccut.Image = Nothing
+    End Sub
+
     Private Sub mdbMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mdbMenuItem.Click
 
         MsgBox("注册后方可导出为Excel。", MsgBoxStyle.Exclamation)

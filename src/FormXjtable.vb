@@ -90,7 +90,7 @@ Public Class FormXjtable
     Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Enter
 
     End Sub
-    Private Sub Butxj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butxj.Click, Buttc.Click
+    Private Sub Butxj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butxj.Click
         Dim crtable As String
         Dim dmltable As String
         Dim maxitem As String
@@ -168,6 +168,9 @@ Public Class FormXjtable
         End While
         myb.Close()
         ClassDB.disp()
+    End Sub
+    Private Sub Buttc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Buttc.Click
+        Me.Close()
     End Sub
     Private Sub Butde_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butde.Click
         Dim crtable As String

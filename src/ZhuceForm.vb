@@ -11,7 +11,10 @@ Public Class ZhuceForm
         Dim str As String = ""
         Dim qu As String
 
-        qu = ZhuceForm.PhysicalDrive.GetSerialNumber(0)
+        Try
+            qu = ZhuceForm.PhysicalDrive.GetSerialNumber(0)
+        Catch ex As NotSupportedException
+        End Try
         If qu = "" Then qu = "AGT2KUY6JGVB8R"
 
         str = toapin2(qu)
