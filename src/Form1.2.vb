@@ -315,9 +315,9 @@ Partial Public Class Form1
         Comgx1.Enabled = False
         Comgx2.Enabled = False
         Comgx3.Enabled = False
-        Comgx1.Enabled = False
-        Comgx2.Enabled = False
-        Comgx3.Enabled = False
+        Comvu1.Enabled = False
+        Comvu2.Enabled = False
+        Comvu3.Enabled = False
     End Sub
     Private Sub Comxm1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles Comxm1.SelectedIndexChanged
         If Comxm1.Text <> "" Then

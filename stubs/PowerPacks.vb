@@ -6,7 +6,6 @@ Namespace Global.Microsoft.VisualBasic.PowerPacks
     Public Class ShapeContainer
         Inherits System.Windows.Forms.Control
         Private ReadOnly _shapes As New ShapeCollection(Me)
-        Private hooked As Boolean
 
         Public ReadOnly Property Shapes() As ShapeCollection
             Get
@@ -14,17 +13,26 @@ Namespace Global.Microsoft.VisualBasic.PowerPacks
             End Get
         End Property
 
+        ' The container lies behind its sibling controls and draws its shapes over them too.
+        Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+            MyBase.OnParentChanged(e)
+            If Parent Is Nothing Then Exit Sub
+            For Each c As Control In Parent.Controls
+                Hook(c)
+            Next
+            AddHandler Parent.ControlAdded, Sub(sender As Object, a As ControlEventArgs) Hook(a.Control)
+        End Sub
+
+        Private Sub Hook(ByVal c As Control)
+            If c Is Me Then Exit Sub
+            AddHandler c.Paint, AddressOf OverPaint
+            AddHandler c.MouseMove, AddressOf OverMouseMove
+            AddHandler c.MouseUp, AddressOf OverMouseUp
+            SendToBack()
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
             MyBase.OnPaint(e)
-            If Not hooked AndAlso Parent IsNot Nothing Then
-                hooked = True
-                For i As Integer = 0 To Parent.Controls.GetChildIndex(Me) - 1
-                    Dim c As Control = Parent.Controls(i)
-                    AddHandler c.Paint, AddressOf OverPaint
-                    AddHandler c.MouseMove, AddressOf OverMouseMove
-                    AddHandler c.MouseUp, AddressOf OverMouseUp
-                Next
-            End If
             DrawShapes(e.Graphics)
         End Sub
 
@@ -34,7 +42,7 @@ Namespace Global.Microsoft.VisualBasic.PowerPacks
             Next
         End Sub
 
-        ' The controls above the container get the shapes drawn over them, shifted to their place.
+        ' The sibling controls get the shapes drawn over them, shifted to their place.
         Private Sub OverPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
             Dim c As Control = sender
             e.Graphics.TranslateTransform(Left - c.Left, Top - c.Top)
@@ -83,11 +91,7 @@ Namespace Global.Microsoft.VisualBasic.PowerPacks
 
         Friend Sub Redraw()
             Invalidate()
-            If Parent IsNot Nothing Then
-                For i As Integer = 0 To Parent.Controls.GetChildIndex(Me) - 1
-                    Parent.Controls(i).Invalidate()
-                Next
-            End If
+            If Parent IsNot Nothing Then Parent.Invalidate(True)
         End Sub
     End Class
 
