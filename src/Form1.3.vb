@@ -556,7 +556,13 @@ Partial Public Class Form1
             m_ip = IntPtr.Zero
         End If
         m_ip = cam.GetFrame()
-        Dim frame As New Bitmap(VIDEOWIDTH, VIDEOHEIGHT, VIDEOWIDTH * VIDEOBITSPERPIXEL / 8, PixelFormat.Format24bppRgb, m_ip)
+        ' The frame's rows need no padding at this width, so it is copied in one piece.
+        Dim frame As New Bitmap(VIDEOWIDTH, VIDEOHEIGHT, PixelFormat.Format24bppRgb)
+        Dim bits As BitmapData = frame.LockBits(New Rectangle(0, 0, VIDEOWIDTH, VIDEOHEIGHT), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb)
+        Dim buf(VIDEOWIDTH * VIDEOHEIGHT * VIDEOBITSPERPIXEL / 8 - 1) As Byte
+        Marshal.Copy(m_ip, buf, 0, buf.Length)
+        Marshal.Copy(buf, 0, bits.Scan0, buf.Length)
+        frame.UnlockBits(bits)
         ' Rec2 shows on picView the part of the frame that is cut.
         Me.Rec2.Size = New Size(w / wl, h / hl)
         Dim x As Integer = (Me.ShapeContainer1.Left + Me.Rec2.Location.X - Me.picView.Left) * wl
