@@ -555,6 +555,11 @@ Partial Public Class Form1
             If p.X <= maxx And p.Y <= maxy And p.X > -10 And p.Y > -10 Then
                 Rec2.Location = p
             End If
+        Else
+            ' Before a drag, where the mouse holds the frame, and how far the frame may go.
+            mouseoffset = New Point(Rec2.Location.X - MousePosition.X, Rec2.Location.Y - MousePosition.Y)
+            maxx = picView.Right - Rec2.Size.Width
+            maxy = picView.Bottom - Rec2.Size.Height
         End If
     End Sub
 
