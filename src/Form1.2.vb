@@ -19,10 +19,6 @@ Partial Public Class Form1
         If actable <> "" Then getable("select * from " & actable)
         sxset()
         zpbcadd()
-        For i As Integer = 2 To Grid1.Cols - 1
-            Comzp1.Items.Add(Grid1.Cell(0, i).Text)
-            Comzp2.Items.Add(Grid1.Cell(0, i).Text)
-        Next
         Comsel.Items.AddRange(New String() {"文件名", "表中字段", "自定义文字"})
         Comsel.SelectedIndex = 0
         ' picView shows the whole frame; these scale its points to the frame's.
@@ -633,6 +629,8 @@ Partial Public Class Form1
         Comf1.Items.Clear()
         Comf2.Items.Clear()
         Comzpgs.Items.Clear()
+        Comzp1.Items.Clear()
+        Comzp2.Items.Clear()
         ' Every naming combo box lists the same Grid1 header texts from column 2 onward, in the
         ' same order as the filter combo boxes.
         For i As Integer = 2 To Grid1.Cols - 1
@@ -640,6 +638,8 @@ Partial Public Class Form1
             Comml2.Items.Add(Grid1.Cell(0, i).Text)
             Comf1.Items.Add(Grid1.Cell(0, i).Text)
             Comf2.Items.Add(Grid1.Cell(0, i).Text)
+            Comzp1.Items.Add(Grid1.Cell(0, i).Text)
+            Comzp2.Items.Add(Grid1.Cell(0, i).Text)
         Next
         Comzpgs.Items.Add(".jpg")
         Comzpgs.Items.Add(".bmp")

@@ -1,6 +1,6 @@
 ' Stand-in for the shapes of Microsoft.VisualBasic.PowerPacks (ShapeContainer, LineShape,
-' RectangleShape), which are not to be had here. A ShapeContainer draws its shapes on itself and
-' on the controls above it that they cross, and hands them the mouse there.
+' RectangleShape), which are not to be had here. A ShapeContainer lies behind its sibling controls,
+' draws its shapes on itself and over the siblings they cross, and hands them the mouse there.
 Namespace Global.Microsoft.VisualBasic.PowerPacks
 
     Public Class ShapeContainer
@@ -90,8 +90,7 @@ Namespace Global.Microsoft.VisualBasic.PowerPacks
         End Function
 
         Friend Sub Redraw()
-            Invalidate()
-            If Parent IsNot Nothing Then Parent.Invalidate(True)
+            If Parent IsNot Nothing Then Parent.Invalidate(True) Else Invalidate()
         End Sub
     End Class
 

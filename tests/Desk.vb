@@ -70,13 +70,19 @@ Public Module Desk
         grid.ComboBox(c).SelectedIndex = i
     End Sub
 
+    ''' <summary>报名表管理 as the program opens it (its default instance), shown.</summary>
+    Public Function Manager() As FormXjtable
+        Dim x As FormXjtable = WindowsApplication1.My.MyProject.Forms.FormXjtable
+        x.Show()
+        Return x
+    End Function
+
     ''' <summary>
     ''' Makes a table in 报名表管理 as the user does and sets it current. Fields are "name:type",
     ''' the type an index of 文本型, 数字型, 日期型, 备注型.
     ''' </summary>
     Public Function MakeTable(ByVal name As String, ByVal ParamArray fields() As String) As FormXjtable
-        Dim x As FormXjtable = WindowsApplication1.My.MyProject.Forms.FormXjtable
-        x.Show()
+        Dim x As FormXjtable = Manager()
         x.TextBox1.Text = name
         For r As Integer = 1 To fields.Length
             x.Grid1.Cell(r, 1).Text = fields(r - 1).Split(":"c)(0)

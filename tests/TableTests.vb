@@ -27,8 +27,7 @@ Public Class TableTests
     <Fact>
     Public Sub RefusesATableWithoutNameFieldsOrWithADoubleField()
         NewDatabase()
-        Dim x As FormXjtable = WindowsApplication1.My.MyProject.Forms.FormXjtable
-        x.Show()
+        Dim x As FormXjtable = Manager()
         x.Grid1.Cell(1, 1).Text = "姓名"
         Pick(x.Grid1, 1, 2, 0)
         x.Butxj.PerformClick()
@@ -47,8 +46,7 @@ Public Class TableTests
     Public Sub BrowsesATableAndGoesBack()
         Dim f As Form1 = Desk4()
         Enter(f, "张三", "2001-05-06", "75", "2A")
-        Dim x As FormXjtable = WindowsApplication1.My.MyProject.Forms.FormXjtable
-        x.Show()
+        Dim x As FormXjtable = Manager()
         x.ListBox1.SelectedIndex = 0
         x.Butll.PerformClick()
         Assert.Equal("张三", x.Grid1.Cell(1, 2).Text)
@@ -64,8 +62,7 @@ Public Class TableTests
         f.Texcjw.Text = "120"
         f.Texcjh.Text = "160"
         f.Butsize.PerformClick()
-        Dim x As FormXjtable = WindowsApplication1.My.MyProject.Forms.FormXjtable
-        x.Show()
+        Dim x As FormXjtable = Manager()
         x.ListBox1.SelectedIndex = 0
         x.Butde.PerformClick()
         Assert.Empty(x.ListBox1.Items)
@@ -90,8 +87,7 @@ Public Class TableTests
     <Fact>
     Public Sub ExitClosesTheManagerAndMakesNoTable()
         NewDatabase()
-        Dim x As FormXjtable = WindowsApplication1.My.MyProject.Forms.FormXjtable
-        x.Show()
+        Dim x As FormXjtable = Manager()
         x.TextBox1.Text = "二年级"
         x.Grid1.Cell(1, 1).Text = "姓名"
         Pick(x.Grid1, 1, 2, 0)
