@@ -485,6 +485,10 @@ Partial Public Class Form1
 
     Private Sub xjMenu_Click(sender As System.Object, e As System.EventArgs) Handles xjMenu.Click
         FormXjtable.ShowDialog()
+        ' The lists follow the table that 报名表管理 left current, as at start.
+        sxset()
+        zpbcadd()
+        readzpset(0)
     End Sub
 
 

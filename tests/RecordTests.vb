@@ -190,9 +190,13 @@ Public Class RecordTests
     End Sub
 
     <Fact>
-    Public Sub NewMenuOpensTheTableManager()
-        Dim f As Form1 = Desk4()
+    Public Sub TakesUpTheTableMadeFromTheNewMenu()
+        NewDatabase()
+        Dim f As Form1 = Program()
+        AddHandler WindowsApplication1.My.MyProject.Forms.FormXjtable.Shown, Sub() MakeTable("一年级", "姓名:0", "学号:1")
         f.xjMenu.PerformClick()
-        Assert.Equal({"报名表管理"}, Said)
+        Assert.Contains("报名表管理", Said)
+        Assert.Equal({"姓名", "学号"}, f.Comxm1.Items.Cast(Of String)())
+        Assert.Equal({"姓名", "学号"}, f.Comml1.Items.Cast(Of String)())
     End Sub
 End Class
