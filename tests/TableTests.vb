@@ -1,4 +1,4 @@
-''' <summary>报名表管理 (FormXjtable), 注册 (ZhuceForm) and 关于 (Aboutform).</summary>
+''' <summary>报名表管理 (FormXjtable), 注册 (ZhuceForm), 关于 (Aboutform) and 帮助's file.</summary>
 Public Class TableTests
     Implements IDisposable
 
@@ -123,5 +123,11 @@ Public Class TableTests
         Assert.Contains("版本 " & GetType(Form1).Assembly.GetName().Version.ToString(), a.Labtitle.Text)
         a.Butok.PerformClick()
         Assert.True(a.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub ShipsTheHelpFileBesideTheProgram()
+        Dim help As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(Form1).Assembly.CodeBase).LocalPath), "bmzxhelp.chm")
+        Assert.Equal("ITSF", System.Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(help), 0, 4))
     End Sub
 End Class
