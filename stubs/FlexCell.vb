@@ -932,10 +932,13 @@ Namespace FlexCell
 
         Public Sub PrintPreview()
             NeedPrinter()
+            ' Mono's preview leaves its own print controller on the document: Print needs it back.
+            Dim controller As System.Drawing.Printing.PrintController = doc.PrintController
             Using dlg As New PrintPreviewDialog
                 dlg.Document = doc
                 dlg.ShowDialog(FindForm)
             End Using
+            doc.PrintController = controller
         End Sub
 
         Public Sub ShowPageSetupDialog()
@@ -965,6 +968,9 @@ Namespace FlexCell
             For c As Integer = 1 To dgv.ColumnCount
                 If dgv.Columns(c - 1).Visible Then cols.Add(c)
             Next
+            ' Mono places text in the surface's own units whatever the page unit, and a printer's
+            ' are points, so a printed page is drawn in points (the preview's are its pixels).
+            If Not doc.PrintController.IsPreview Then e.Graphics.PageUnit = GraphicsUnit.Point
             Dim y As Integer = e.MarginBounds.Top
             y = PrintLine(e, 0, cols, y, dgv.ColumnHeadersHeight)
             Dim first As Integer = printRow
@@ -979,10 +985,11 @@ Namespace FlexCell
 
         Private Function PrintLine(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal row As Integer, ByVal cols As List(Of Integer), ByVal y As Integer, ByVal h As Integer) As Integer
             Dim x As Integer = e.MarginBounds.Left
+            Dim k As Single = If(e.Graphics.PageUnit = GraphicsUnit.Point, 0.72F, 1)
             Using pen As New Pen(Color.Black)
                 For Each c As Integer In cols
                     Dim w As Integer = If(c = 0, dgv.RowHeadersWidth, dgv.Columns(c - 1).Width)
-                    Dim rc As New Rectangle(x, y, w, h)
+                    Dim rc As New RectangleF(x * k, y * k, w * k, h * k)
                     Dim vc As DataGridViewCell = ViewCell(row, c)
                     Dim f As Font = If(vc.Style.Font, dgv.Font)
                     Dim fore As Color = If(vc.Style.ForeColor.IsEmpty, Color.Black, vc.Style.ForeColor)
@@ -1000,11 +1007,11 @@ Namespace FlexCell
                         sf.Alignment = StringAlignment.Far
                     End If
                     Dim s As String = Cell(row, c).Text
-                    If e.Graphics.MeasureString(s, f).Width > w - 4 Then sf.Alignment = StringAlignment.Near
+                    If e.Graphics.MeasureString(s, f).Width > rc.Width - 4 * k Then sf.Alignment = StringAlignment.Near
                     Using b As New SolidBrush(fore)
-                        e.Graphics.DrawString(s, f, b, New RectangleF(rc.X + 2, rc.Y, rc.Width - 4, rc.Height), sf)
+                        e.Graphics.DrawString(s, f, b, New RectangleF(rc.X + 2 * k, rc.Y, rc.Width - 4 * k, rc.Height), sf)
                     End Using
-                    e.Graphics.DrawRectangle(pen, rc)
+                    e.Graphics.DrawRectangle(pen, rc.X, rc.Y, rc.Width, rc.Height)
                     x += w
                 Next
             End Using
