@@ -91,7 +91,7 @@ Public Class ClassDB ''''''''数据库操作方法类' '''''''''''''''''''''
         com.Parameters.AddRange(para)
         Return com.ExecuteNonQuery
     End Function
-    Public Shared Function ExecuteNonQuery(ByVal para() As System.Data.SqlClient.SqlParameter, ByVal ProcedureName As String) As Integer
+    Public Shared Function ExecuteNonQuery(ByVal para() As OleDbParameter, ByVal ProcedureName As String) As Integer
         Dim odrcmd As System.Data.OleDb.OleDbCommand = New System.Data.OleDb.OleDbCommand
         odrcmd.Connection = ClassDB.NewConn
         odrcmd.CommandText = ProcedureName
@@ -134,7 +134,7 @@ Public Class ClassDB ''''''''数据库操作方法类' '''''''''''''''''''''
         If Not (com Is Nothing) Then com.Dispose()
     End Sub
 
-    Public Shared Function GetScalar(ByVal sql As String, ByVal para() As System.Data.SqlClient.SqlParameter) As Integer ''''带参数获取单个值''''''''''
+    Public Shared Function GetScalar(ByVal sql As String, ByVal para() As OleDbParameter) As Integer ''''带参数获取单个值''''''''''
         com = New OleDbCommand(sql, NewConn)
         com.Parameters.AddRange(para)
         Return Convert.ToInt32(com.ExecuteScalar)
@@ -156,7 +156,7 @@ Public Class ClassDB ''''''''数据库操作方法类' '''''''''''''''''''''
 
         End Try
     End Function
-    Public Shared Function GetReader(ByVal sql As String, ByVal para() As System.Data.SqlClient.SqlParameter) As OleDbDataReader
+    Public Shared Function GetReader(ByVal sql As String, ByVal para() As OleDbParameter) As OleDbDataReader
         com = New OleDbCommand(sql, NewConn)
         com.Parameters.AddRange(para)
         reader = com.ExecuteReader()
@@ -181,7 +181,7 @@ Public Class ClassDB ''''''''数据库操作方法类' '''''''''''''''''''''
             If Not (com Is Nothing) Then com.Dispose()
         End Try
     End Function
-    Public Shared Function GetDataSet(ByVal sql As String, ByVal para() As System.Data.SqlClient.SqlParameter) As DataTable '''''带参数 GetDataSet''''
+    Public Shared Function GetDataSet(ByVal sql As String, ByVal para() As OleDbParameter) As DataTable '''''带参数 GetDataSet''''
         Dim ds As New DataSet
         com = New OleDbCommand(sql, NewConn)
         com.Parameters.AddRange(para)

@@ -25,10 +25,10 @@ Public Class DBOp
         oleCmd = New OleDbCommand(SQLString, oleConn)
         Try
             oleCmd.CommandType = CommandType.Text
-            Dim arr() As String = SQLString.Split(" ")
+            Dim arr() As String = SQLString.Trim.Split(" ")
 
             ' InStr gives the match position, and any nonzero position counts as a write. Partial
-            ' words such as "DEL" also match, and an empty first word matches at position 1.
+            ' words such as "DEL" also match.
             If InStr("INSERT,DELETE,UPDATE", arr(0).ToUpper()) Then
                 If oleConn.State <> ConnectionState.Open Then
                     oleConn.Open()

@@ -181,9 +181,9 @@ Partial Public Class Form1
     End Function
     Private Sub deldate()
         ' Column 1 of Grid1 holds the record ID, and it is converted from the cell text to
-        ' Integer.
-        Dim id As Integer = Grid1.Cell(Grid1.ActiveCell.Row, 1).Text
+        ' Integer; row 0 is the header, so no data row selected gives -1.
         Dim hg As Integer = Grid1.ActiveCell.Row
+        Dim id As Integer = If(hg > 0, Grid1.Cell(hg, 1).Text, -1)
         If id < 0 Then
             MsgBox("请先在右表中选择行再编辑！")
         Else
@@ -402,7 +402,7 @@ Partial Public Class Form1
             End If
         End If
         sx = s & s1 & s2
-        getable("select * from " & actable & " where " & sx)
+        getable("select * from " & actable & If(sx = "", "", " where " & sx))
     End Sub
 
     Private Sub Rador_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles Rador.CheckedChanged

@@ -215,7 +215,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Butf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Butf.Click
-        If Me.Fd.ShowDialog Then
+        If Me.Fd.ShowDialog = DialogResult.OK Then
             Me.Butf.Font = Me.Fd.Font
             Me.Butf.ForeColor = Me.Fd.Color
         Else
@@ -435,26 +435,25 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim fs As FileStream
         Dim sxs As String
+        Dim shown As Image = Me.Picold.Image
         ' The timer polls until the saved photo exists and shows the placeholder until then. It
         ' stops only once the file is found. File.Exists is False for an empty path, so that case
         ' also shows the placeholder.
         If File.Exists(Me.oldfphat) Then
             If Me.oldfphat <> "" Then
-                ' Loaded through a stream that is then disposed, rather than Image.FromFile, which
-                ' keeps the file locked.
-                fs = New FileStream(Me.oldfphat, FileMode.Open, FileAccess.Read)
-                Me.Picold.Image = Image.FromStream(fs)
-                fs.Dispose()
+                ' Read into memory, which the image keeps as its source, rather than Image.FromFile,
+                ' which keeps the file locked.
+                Me.Picold.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(Me.oldfphat)))
             End If
             Me.Timer1.Enabled = False
         Else
             sxs = Application.StartupPath
             If sxs.Last <> "\" Then sxs = sxs & "\"
-            Me.Picold.Image = Image.FromStream(File.OpenRead(sxs.Trim & "nopho.jpg"))
+            Me.Picold.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(sxs.Trim & "nopho.jpg")))
 
         End If
+        If shown IsNot Nothing AndAlso shown IsNot Me.Picold.Image Then shown.Dispose()
     End Sub
 
     Private Sub Grid2_EnterRow(ByVal Sender As Object, ByVal e As FlexCell.Grid.EnterRowEventArgs) Handles Grid2.EnterRow

@@ -731,7 +731,7 @@ Partial Class Form1
         '
         resources.ApplyResources(Me.LineShape4, "LineShape4")
         Me.LineShape4.Cursor = System.Windows.Forms.Cursors.Default
-        Me.LineShape4.Name = "LineShape3"
+        Me.LineShape4.Name = "LineShape4"
         '
         'LineShape3
         '

@@ -192,9 +192,10 @@ Public Class FormXjtable
         End If
 
         Try
-            ' An exception in any step skips the remaining steps and is ignored. The list is
-            ' reloaded either way.
+            ' The photo settings go only once the table and its bmtb row are gone; a failure
+            ' (-1, rolled back) is reported. The list is reloaded either way.
             hr = ClassDB.ExecuteNonQuery1(crtable, dmltable)
+            If hr < 0 Then MsgBox("删除失败！") : Exit Try
             Dim tjj As String
             tjj = "DELETE FROM [setable] where tam='" & htable & "'"
             Dim hhr As Integer

@@ -18,7 +18,7 @@ Module Module2
     Public Function delast(ByVal st As String, ByRef f As String) As String
         Dim str As String = ""
         st = st.Trim
-        If Mid(st, Len(st), 1) = f Then
+        If Len(st) > 0 AndAlso Mid(st, Len(st), 1) = f Then
             str = Mid(st, 1, Len(st) - 1)
             delast = str
         Else

@@ -96,12 +96,6 @@ Namespace Global.System.Data.OleDb
                 Items.Add(New KeyValuePair(Of String, Object)(p.ParameterName, p.Value))
             Next
         End Sub
-
-        Public Sub AddRange(ByVal values As System.Data.SqlClient.SqlParameter())
-            For Each p As System.Data.SqlClient.SqlParameter In values
-                Items.Add(New KeyValuePair(Of String, Object)(p.ParameterName, p.Value))
-            Next
-        End Sub
     End Class
 
     ''' <summary>

@@ -39,4 +39,25 @@ Public Class DatabaseTests
         Assert.True(dr.Read())
         Assert.Equal("bmb2", dr(0))
     End Sub
+
+    <Fact>
+    Public Sub TakesOleDbParametersInTheParameterisedCalls()
+        NewDatabase()
+        ClassDB.ExecuteNonQuery("INSERT INTO bmtb (表名,报名表名) VALUES ('bmb1','a')")
+        ClassDB.ExecuteNonQuery("INSERT INTO bmtb (表名,报名表名) VALUES ('bmb2','b')")
+        ' The program's OleDb stand-in has System.Data's full names, so its type is taken from the program.
+        Dim t As Type = GetType(ClassDB).Assembly.GetType("System.Data.OleDb.OleDbParameter")
+        Dim para = Function() As Object
+                       Dim a As Array = Array.CreateInstance(t, 1)
+                       a.SetValue(Activator.CreateInstance(t, "@t", "bmb2"), 0)
+                       Return a
+                   End Function
+        Assert.Equal(1, ClassDB.GetScalar("select count(*) from bmtb where [表名]=@t", para()))
+        Dim dr = ClassDB.GetReader("select [报名表名] from bmtb where [表名]=@t", para())
+        Assert.True(dr.Read())
+        Assert.Equal("b", dr(0))
+        Dim table As DataTable = ClassDB.GetDataSet("select [报名表名] from bmtb where [表名]=@t", para())
+        Assert.Equal("b", table.Rows(0)(0))
+        ClassDB.disp()
+    End Sub
 End Class

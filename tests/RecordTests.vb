@@ -30,6 +30,8 @@ Public Class RecordTests
         Assert.True(f.Visible)
         Assert.Equal("当前表：", f.StatusStrip1.Items(0).Text)
         Assert.Empty(Said)
+        f.Butsav.PerformClick()
+        Assert.Equal({"保存失败！"}, Said)
     End Sub
 
     <Fact>
@@ -70,6 +72,9 @@ Public Class RecordTests
         Dim f As Form1 = Desk4()
         Enter(f, "张三", "2001-05-06", "75", "2A")
         Enter(f, "李四", "2002-01-02", "60", "2B")
+        f.Grid1.View.CurrentCell = Nothing
+        f.Butdel.PerformClick()
+        Assert.Equal({"请先在右表中选择行再编辑！"}, Said)
         f.Grid1.View.CurrentCell = f.Grid1.View(2, 0)
         Reply = DialogResult.No
         f.Butdel.PerformClick()
