@@ -32,7 +32,7 @@ Partial Public Class Form1
 
     Private Sub Butsav_Click(sender As System.Object, e As System.EventArgs) Handles Butsav.Click
         If Butsav.Tag = "E" Then
-            editdate(Grid1.Cell(Grid1.ActiveCell.Row, 1).Text)
+            If IsNumeric(Grid1.Cell(Grid1.ActiveCell.Row, 1).Text) Then editdate(Grid1.Cell(Grid1.ActiveCell.Row, 1).Text) Else MsgBox("请先在右表中选择行再编辑！")
             Exit Sub
         End If
         Dim n As Integer = lrow
@@ -181,9 +181,9 @@ Partial Public Class Form1
     End Function
     Private Sub deldate()
         ' Column 1 of Grid1 holds the record ID, and it is converted from the cell text to
-        ' Integer; row 0 is the header, so no data row selected gives -1.
+        ' Integer; the header ("ID") or the empty last row, when no data row is selected, gives -1.
         Dim hg As Integer = Grid1.ActiveCell.Row
-        Dim id As Integer = If(hg > 0, Grid1.Cell(hg, 1).Text, -1)
+        Dim id As Integer = If(IsNumeric(Grid1.Cell(hg, 1).Text), Grid1.Cell(hg, 1).Text, -1)
         If id < 0 Then
             MsgBox("请先在右表中选择行再编辑！")
         Else

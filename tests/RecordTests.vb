@@ -63,6 +63,10 @@ Public Class RecordTests
         f.Butedt.PerformClick()
         Assert.Equal("李四", f.Grid2.Cell(2, 2).Text)
         f.Grid2.Cell(4, 2).Text = "99.5"
+        f.Grid1.View.CurrentCell = f.Grid1.View(2, 2)
+        f.Butsav.PerformClick()
+        Assert.Equal({"请先在右表中选择行再编辑！"}, Said)
+        f.Grid1.View.CurrentCell = f.Grid1.View(2, 1)
         f.Butsav.PerformClick()
         Assert.Equal({"75", "99.5"}, Column(f, 4))
     End Sub
@@ -72,7 +76,7 @@ Public Class RecordTests
         Dim f As Form1 = Desk4()
         Enter(f, "张三", "2001-05-06", "75", "2A")
         Enter(f, "李四", "2002-01-02", "60", "2B")
-        f.Grid1.View.CurrentCell = Nothing
+        f.Grid1.View.CurrentCell = f.Grid1.View(2, 2)
         f.Butdel.PerformClick()
         Assert.Equal({"请先在右表中选择行再编辑！"}, Said)
         f.Grid1.View.CurrentCell = f.Grid1.View(2, 0)
