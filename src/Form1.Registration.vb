@@ -425,7 +425,7 @@ Partial Public Class Form1
         Comvu3.Enabled = Che3.Checked
     End Sub
 
-    Private Sub TextBox1_TextChanged(sender As System.Object, e As System.EventArgs) Handles Texbt.TextChanged
+    Private Sub Texbt_TextChanged(sender As System.Object, e As System.EventArgs) Handles Texbt.TextChanged
 
     End Sub
 
@@ -433,7 +433,7 @@ Partial Public Class Form1
         getable("select * from " & actable)
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles Comtj.SelectedIndexChanged
+    Private Sub Comtj_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles Comtj.SelectedIndexChanged
 
     End Sub
 
@@ -518,7 +518,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub PictureBox2_Click(sender As System.Object, e As System.EventArgs) Handles Picsave.Click
+    Private Sub Picsave_Click(sender As System.Object, e As System.EventArgs) Handles Picsave.Click
         Piccut.Visible = True
         picView.Visible = False
     End Sub
