@@ -246,7 +246,7 @@ Partial Class Form1
         resources.ApplyResources(Me.Grid2, "Grid2")
         Me.Grid2.CheckedImage = CType(resources.GetObject("Grid2.CheckedImage"), System.Drawing.Bitmap)
         Me.Grid2.DefaultFont = New System.Drawing.Font("宋体", 10.5!)
-        Me.Grid2.EnterKeyMoveTo = CType(1, FlexCell.MoveToEnum)
+        Me.Grid2.EnterKeyMoveTo = FlexCell.MoveToEnum.NextRow
         Me.Grid2.GridColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
         Me.Grid2.Name = "Grid2"
         Me.Grid2.UncheckedImage = CType(resources.GetObject("Grid2.UncheckedImage"), System.Drawing.Bitmap)

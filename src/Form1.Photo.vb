@@ -396,7 +396,7 @@ Partial Public Class Form1
                 m_ip = IntPtr.Zero
             End If
 
-            cam = New Capture(0, VIDEOWIDTH, VIDEOHEIGHT, VIDEOBITSPERPIXEL, picView, Me.NumD1.Value)
+            cam = New Capture(VIDEODEVICE, VIDEOWIDTH, VIDEOHEIGHT, VIDEOBITSPERPIXEL, picView, Me.NumD1.Value)
         Catch ex As Exception
 
         End Try

@@ -24,7 +24,7 @@ Partial Public Class Form1
         ' picView shows the whole frame; these scale its points to the frame's.
         wl = VIDEOWIDTH / picView.Width
         hl = VIDEOHEIGHT / picView.Height
-        cam = New Capture(0, VIDEOWIDTH, VIDEOHEIGHT, VIDEOBITSPERPIXEL, picView, Me.NumD1.Value)
+        cam = New Capture(VIDEODEVICE, VIDEOWIDTH, VIDEOHEIGHT, VIDEOBITSPERPIXEL, picView, Me.NumD1.Value)
         dw = True
         Rad1.Checked = True
         Radfs1.Checked = True
@@ -451,7 +451,7 @@ Partial Public Class Form1
         With Grid1
             .Column(1).Width = ws
             For i As Integer = 1 To .Cols - 1
-                .Column(i).Alignment = CType(10, FlexCell.AlignmentEnum)
+                .Column(i).Alignment = FlexCell.AlignmentEnum.CenterCenter
             Next
         End With
     End Sub

@@ -16,11 +16,11 @@ Public Class FormXjtable
     End Sub
     Sub xjfel()
         With Grid1
-            .AutoRedraw = Not True
+            .AutoRedraw = False
             .Rows = 20
             .Cols = 4
-            .DisplayFocusRect = Not True
-            .BoldFixedCell = Not True
+            .DisplayFocusRect = False
+            .BoldFixedCell = False
             .Cell(0, 1).Text = "列名"
             .Cell(0, 2).Text = "数据类型"
             .Cell(0, 3).Text = "说明"
