@@ -272,18 +272,18 @@ Partial Public Class Form1
         Dim tables As String
         Dim tabvalue As String
         Dim retar As Integer
-        Dim updateTemplateSql As String
+        Dim zpsetsql As String
         Dim selecttable As String
         Dim zpsetf As String
         ' Counts matching rows to choose between UPDATE and INSERT. The first value of
-        ' updateTemplateSql is always replaced below.
+        ' zpsetsql is always replaced below.
         selecttable = "select [tam] from  setable where tam='" & Replace(actable, "'", "''") & "'"
         zpsetf = "tam,mr,mra,mrb,mrac,mrbc,zpma,zpmb,zpmc,zpmqc,zpmq,zpgs"
         Dim dar As OleDbDataReader
         Dim daret As Integer
         ' Single quotes in user text and actable are doubled throughout, so they stay inside the
         ' SQL string literals.
-        updateTemplateSql = "UPDATE [tam] SET 当前=0 where tam='" & Replace(actable, "'", "''") & "'"
+        zpsetsql = "UPDATE [tam] SET 当前=0 where tam='" & Replace(actable, "'", "''") & "'"
         dar = ClassDB.GetReader(selecttable)
         daret = 0
         While dar.Read
@@ -299,7 +299,7 @@ Partial Public Class Form1
             ' replaced, not merged.
             If b = 1 Then tables = "[sw]=" & Val(Me.Texcjw.Text) & ",[sh]=" & Val(Me.Texcjh.Text)
             tabvalue = "UPDATE [setable] SET " & tables & " where tam='" & Replace(actable, "'", "''") & "'"
-            updateTemplateSql = tabvalue
+            zpsetsql = tabvalue
 
         Else
             tables = "'" & Replace(Me.Texml.Text.Trim, "'", "''") & "'," & Me.Comml1.SelectedIndex & "," & Me.Comml2.SelectedIndex & "," & Me.Cheml1.Checked & "," & Me.Cheml2.Checked & ","
@@ -313,9 +313,9 @@ Partial Public Class Form1
                 tabvalue = "'" & Replace(actable, "'", "''") & "'," & Val(Me.Texcjw.Text) & "," & Val(Me.Texcjh.Text)
             End If
             tabvalue = "INSERT INTO setable (" & zpsetf & ") VALUES (" & tabvalue & ")"
-            updateTemplateSql = tabvalue
+            zpsetsql = tabvalue
         End If
-        retar = ClassDB.ExecuteNonQuery(updateTemplateSql)
+        retar = ClassDB.ExecuteNonQuery(zpsetsql)
         ' Zero affected rows is the only failure reported. Exceptions from ClassDB are not caught
         ' here.
         If retar > 0 Then

@@ -524,7 +524,6 @@ Partial Public Class Form1
     End Sub
 
     Public Sub rec(ByVal w As Integer, ByVal h As Integer, ByVal ce As Boolean)
-        Dim j As Integer = 2
         If ce = True Then
 
         End If

@@ -101,7 +101,6 @@ Public Class FormXjtable
             Return
         End If
         indbm = "select max(ID) from bmtb"
-        Dim mydb As New ClassDB
         ' The physical name is "bmb" plus the largest bmtb ID plus one. For example, a max ID of 7
         ' gives "bmb8".
         mytable = "bmb" + (Val(ClassDB.GetScalar(indbm)) + 1).ToString
